@@ -1,0 +1,87 @@
+Imports System, System.Drawing
+Imports System.Windows.Forms
+Namespace XLControls
+Public Class XLButton
+    Inherits Control
+    Private XLButtenImg As Image
+    Private XLButtenState As MouseButtons = MouseButtons.None
+    ''' <summary>
+    ''' This starts different from None, so the first state change always repaints.
+    ''' </summary>
+    Private XLButtenLast As MouseButtons = MouseButtons.Right
+    Private XLButtenSize As Size
+    Protected Overrides ReadOnly Property DefaultSize() As System.Drawing.Size
+        Get
+            Dim tempSize As New Size(25, 18)
+            Return tempSize
+        End Get
+    End Property
+    ''' <summary>
+    ''' The image is read at once, so it must not be Nothing. Its width holds four equal frames.
+    ''' </summary>
+    Public Sub New(ByVal img As Bitmap)
+        XLButtenImg = img
+        XLButtenSize.Width = XLButtenImg.Width
+        XLButtenSize.Height = XLButtenImg.Height
+        BackColor = Color.White
+    End Sub
+    Protected Overloads Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        MyBase.OnPaint(e)
+        Dim SrcRect As New Rectangle
+        Dim DestRect As New Rectangle
+        ' DestRect picks the source frame. Idle hover shows the second frame, a left press the
+        ' third, and any other state the first. For example, a 100 px wide image gives 25 px
+        ' frames.
+        Select Case XLButtenState
+            Case MouseButtons.None
+                DestRect.X = CInt(XLButtenSize.Width / 4)
+            Case MouseButtons.Middle
+                DestRect.X = 0
+            Case MouseButtons.Left
+                DestRect.X = CInt(XLButtenSize.Width / 2)
+        End Select
+        SrcRect.X = 0
+        SrcRect.Y = 0
+        SrcRect.Width = XLButtenSize.Width \ 4
+        SrcRect.Height = CInt(XLButtenSize.Height)
+        DestRect.Height = XLButtenImg.Height
+        DestRect.Width = XLButtenSize.Width \ 4
+        DestRect.Y = 0
+        e.Graphics.DrawImage(XLButtenImg, SrcRect, DestRect, GraphicsUnit.Pixel)
+    End Sub
+    Protected Overloads Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        XLButtenState = e.Button
+        IsRedraw()
+    End Sub
+    Protected Overloads Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        XLButtenState = MouseButtons.None
+        IsRedraw()
+    End Sub
+
+    Protected Overloads Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+        MyBase.OnMouseLeave(e)
+        ' Middle marks that the pointer has left. A middle-button press shows the same frame.
+        XLButtenState = MouseButtons.Middle
+        IsRedraw()
+    End Sub
+    Protected Overloads Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        MyBase.OnMouseMove(e)
+        If (e.Button = MouseButtons.None) Then
+            ' ...user moved mouse over control with no button pressed
+            XLButtenState = MouseButtons.None
+            IsRedraw()
+        End If
+    End Sub
+    ''' <summary>
+    ''' The control repaints only when the state changes, so repeated mouse moves trigger no redraw.
+    ''' </summary>
+    Private Sub IsRedraw()
+        If (XLButtenLast <> XLButtenState) Then
+            XLButtenLast = XLButtenState
+            Invalidate()
+        End If
+    End Sub
+End Class
+End Namespace
