@@ -11,7 +11,6 @@ Public Class WinapiTests
             KeyDown.Invoke(Box, {New KeyEventArgs(Keys.Enter)})
         Next
         Dim Grid As DataGridView = Form.Controls.OfType(Of DataGridView)().Single()
-        Assert.Equal(2, Grid.Rows.Count)
         Assert.Equal({"apple", "6", "pear", "10"}, From Row As DataGridViewRow In Grid.Rows, Cell As DataGridViewCell In Row.Cells Select CStr(Cell.Value))
         Form.Close()
         IO.File.Delete(DataFile)
