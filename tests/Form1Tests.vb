@@ -1,4 +1,6 @@
 Imports WindowsApplication1.XLControls
+' Mono's Windows Forms crashes when controls are made on several threads at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 Public Class Form1Tests
     Private Shared Sub Click(ByVal button As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
