@@ -9,6 +9,9 @@ Public Class Form1
     Private WithEvents MinButton As New XLControls.XLButton(My.Resources.Min)
     Private WithEvents SqlBox As New TextBox
     Private ResultGrid As New DataGridView
+    Private TitleImage As Bitmap = My.Resources.Title
+    Private LineImage As Bitmap = My.Resources.Line
+    Private LineXImage As Bitmap = My.Resources.LineX
     Private Db As New Winapi("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(Application.StartupPath, "data.mdb"))
     Public Sub New()
         FormBorderStyle = FormBorderStyle.None
@@ -19,7 +22,7 @@ Public Class Form1
         MinButton.Anchor = CloseButton.Anchor
         Controls.Add(CloseButton)
         Controls.Add(MinButton)
-        Padding = New Padding(My.Resources.Line.Width, My.Resources.Title.Height, My.Resources.Line.Width, My.Resources.LineX.Height)
+        Padding = New Padding(LineImage.Width, TitleImage.Height, LineImage.Width, LineXImage.Height)
         ResultGrid.AllowUserToAddRows = False
         ResultGrid.Dock = DockStyle.Fill
         SqlBox.Dock = DockStyle.Top
@@ -29,12 +32,10 @@ Public Class Form1
     Protected Overloads Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MyBase.OnPaint(e)
         e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
-        Dim Edge As Integer = My.Resources.Line.Width
-        Dim Bottom As Integer = My.Resources.LineX.Height
-        e.Graphics.DrawImage(My.Resources.Line, 0, 0, Edge, Height)
-        e.Graphics.DrawImage(My.Resources.Line, Width - Edge, 0, Edge, Height)
-        e.Graphics.DrawImage(My.Resources.LineX, 0, Height - Bottom, Width, Bottom)
-        e.Graphics.DrawImage(My.Resources.Title, 0, 0, Width, My.Resources.Title.Height)
+        e.Graphics.DrawImage(LineImage, 0, 0, LineImage.Width, Height)
+        e.Graphics.DrawImage(LineImage, Width - LineImage.Width, 0, LineImage.Width, Height)
+        e.Graphics.DrawImage(LineXImage, 0, Height - LineXImage.Height, Width, LineXImage.Height)
+        e.Graphics.DrawImage(TitleImage, 0, 0, Width, TitleImage.Height)
     End Sub
     Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseButton.Click
         Close()
