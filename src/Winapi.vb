@@ -8,7 +8,7 @@ Public Class Winapi
             Conn = New OleDbConnection(connstring)
             Conn.Open()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Public Sub Close()

@@ -17,11 +17,10 @@ Public Class WinapiTests
     End Sub
 
     <Fact>
-    Public Sub FailuresThrowFromQuery()
+    Public Sub FailuresThrowFromOpenAndQuery()
         Dim Db As New Winapi("Data Source=" & IO.Path.Combine(IO.Path.GetTempPath(), "winapi-test.db"))
         Assert.ThrowsAny(Of Exception)(Function() Db.Query("SELEKT 1"))
         Db.Close()
-        Dim Missing As New Winapi("Data Source=" & IO.Path.Combine(IO.Path.GetTempPath(), "no-such-folder", "x.mdb"))
-        Assert.ThrowsAny(Of Exception)(Function() Missing.Query("SELECT 1"))
+        Assert.ThrowsAny(Of Exception)(Function() New Winapi("Data Source=" & IO.Path.Combine(IO.Path.GetTempPath(), "no-such-folder", "x.mdb")))
     End Sub
 End Class
