@@ -27,27 +27,27 @@ Public Class XLButton
     End Sub
     Protected Overloads Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MyBase.OnPaint(e)
-        Dim SrcRect As New Rectangle
         Dim DestRect As New Rectangle
-        ' DestRect picks the source frame. Idle hover shows the second frame, a left press the
+        Dim SrcRect As New Rectangle
+        ' SrcRect picks the frame. Idle hover shows the second frame, a left press the
         ' third, and any other state the first. For example, a 100 px wide image gives 25 px
         ' frames.
         Select Case XLButtenState
             Case MouseButtons.None
-                DestRect.X = CInt(XLButtenSize.Width / 4)
+                SrcRect.X = CInt(XLButtenSize.Width / 4)
             Case MouseButtons.Middle
-                DestRect.X = 0
+                SrcRect.X = 0
             Case MouseButtons.Left
-                DestRect.X = CInt(XLButtenSize.Width / 2)
+                SrcRect.X = CInt(XLButtenSize.Width / 2)
         End Select
-        SrcRect.X = 0
-        SrcRect.Y = 0
-        SrcRect.Width = XLButtenSize.Width \ 4
-        SrcRect.Height = CInt(XLButtenSize.Height)
-        DestRect.Height = XLButtenImg.Height
-        DestRect.Width = XLButtenSize.Width \ 4
+        DestRect.X = 0
         DestRect.Y = 0
-        e.Graphics.DrawImage(XLButtenImg, SrcRect, DestRect, GraphicsUnit.Pixel)
+        DestRect.Width = XLButtenSize.Width \ 4
+        DestRect.Height = CInt(XLButtenSize.Height)
+        SrcRect.Height = XLButtenImg.Height
+        SrcRect.Width = XLButtenSize.Width \ 4
+        SrcRect.Y = 0
+        e.Graphics.DrawImage(XLButtenImg, DestRect, SrcRect, GraphicsUnit.Pixel)
     End Sub
     Protected Overloads Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         MyBase.OnMouseDown(e)
