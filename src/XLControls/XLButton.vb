@@ -12,8 +12,7 @@ Public Class XLButton
     Private XLButtenSize As Size
     Protected Overrides ReadOnly Property DefaultSize() As System.Drawing.Size
         Get
-            Dim tempSize As New Size(25, 18)
-            Return tempSize
+            Return New Size(25, 18)
         End Get
     End Property
     ''' <summary>
@@ -43,7 +42,7 @@ Public Class XLButton
         DestRect.X = 0
         DestRect.Y = 0
         DestRect.Width = XLButtenSize.Width \ 4
-        DestRect.Height = CInt(XLButtenSize.Height)
+        DestRect.Height = XLButtenSize.Height
         SrcRect.Height = XLButtenImg.Height
         SrcRect.Width = XLButtenSize.Width \ 4
         SrcRect.Y = 0
