@@ -51,32 +51,32 @@ Public Class XLButton
     Protected Overloads Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         MyBase.OnMouseDown(e)
         XLButtenState = e.Button
-        IsRedraw()
+        RedrawIfChanged()
     End Sub
     Protected Overloads Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
         MyBase.OnMouseUp(e)
         XLButtenState = MouseButtons.None
-        IsRedraw()
+        RedrawIfChanged()
     End Sub
 
     Protected Overloads Overrides Sub OnMouseLeave(ByVal e As EventArgs)
         MyBase.OnMouseLeave(e)
         ' Middle marks that the pointer has left. A middle-button press shows the same frame.
         XLButtenState = MouseButtons.Middle
-        IsRedraw()
+        RedrawIfChanged()
     End Sub
     Protected Overloads Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         MyBase.OnMouseMove(e)
         If (e.Button = MouseButtons.None) Then
             ' ...user moved mouse over control with no button pressed
             XLButtenState = MouseButtons.None
-            IsRedraw()
+            RedrawIfChanged()
         End If
     End Sub
     ''' <summary>
     ''' The control repaints only when the state changes, so repeated mouse moves trigger no redraw.
     ''' </summary>
-    Private Sub IsRedraw()
+    Private Sub RedrawIfChanged()
         If (XLButtenLast <> XLButtenState) Then
             XLButtenLast = XLButtenState
             Invalidate()
