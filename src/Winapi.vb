@@ -4,12 +4,8 @@ Public Class Winapi
     Private Cmd As New OleDbCommand
     Private DataAdapter As OleDbDataAdapter
     Public Sub New(ByVal connstring As String)
-        Try
-            Conn = New OleDbConnection(connstring)
-            Conn.Open()
-        Catch ex As Exception
-            Throw
-        End Try
+        Conn = New OleDbConnection(connstring)
+        Conn.Open()
     End Sub
     Public Sub Close()
         Conn.Close()
